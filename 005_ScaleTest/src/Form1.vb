@@ -1,0 +1,79 @@
+Imports System.IO.Ports
+Imports System.Threading
+Public Class Form1
+
+    ''' <summary>
+    ''' Settings must match the scale: 9600 baud, even parity, 7 data bits, one stop bit. Each click
+    ''' opens and closes the port.
+    ''' </summary>
+    Dim sPort As New SerialPort("COM1", 9600, Parity.Even, 7, StopBits.One)
+
+    Private Sub btnGetWeight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetWeight.Click
+
+        Dim ip(15) As Char
+
+        sPort.Open()
+        sPort.Write("W" & Chr(13))
+        ' Waits one second for the reply, blocking the form meanwhile.
+        Thread.Sleep(1000)
+        Try
+            ' Reads up to the Chr(3) end marker, which ReadTo drops; character 0 is never used.
+            ip = sPort.ReadTo(Chr(3)).ToCharArray
+        Catch ex As Exception
+            ttStatus.Text = "Scale Error"
+        End Try
+
+
+        ' Characters 1 to 3 hold the status code; any other code is read as a weight, characters 1
+        ' to 8.
+        If ip(1) & ip(2) & ip(3) = "S10" Then
+            ttStatus.Text = "Scale in motion"
+        ElseIf ip(1) & ip(2) & ip(3) = "S11" Then
+            ttStatus.Text = "Scale Over Capacity"
+        Else
+            lstitems.Items.Add(ip(1) & ip(2) & ip(3) & ip(4) & ip(5) & ip(6) & ip(7) & ip(8))
+        End If
+        sPort.Close()
+    End Sub
+
+    Private Sub btnZero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZero.Click
+
+        Dim p(6) As Char
+
+        sPort.Open()
+        sPort.Write("Z" & Chr(13))
+        Thread.Sleep(1000)
+        Try
+            p = sPort.ReadTo(Chr(3)).ToCharArray
+        Catch ex As Exception
+            ttStatus.Text = "Scale Error"
+        End Try
+        If p(1) & p(2) & p(3) = "S10" Then
+            ttStatus.Text = "Scale in motion"
+        ElseIf p(1) & p(2) & p(3) = "S20" Then
+            ttStatus.Text = "Scale at Zero"
+        End If
+        sPort.Close()
+    End Sub
+
+    Private Sub btnStatus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStatus.Click
+        Dim p(6) As Char
+
+        sPort.Open()
+        sPort.Write("S" & Chr(13))
+        Thread.Sleep(1000)
+        Try
+            p = sPort.ReadTo(Chr(3)).ToCharArray
+        Catch ex As Exception
+            ttStatus.Text = "Scale Error"
+        End Try
+        If p(1) & p(2) & p(3) = "S10" Then
+            ttStatus.Text = "Scale in motion"
+        ElseIf p(1) & p(2) & p(3) = "S20" Then
+            ttStatus.Text = "Scale at Zero and Stable"
+        ElseIf p(1) & p(2) & p(3) = "S00" Then
+            ttStatus.Text = "Scale Not at Zero and Stable"
+        End If
+        sPort.Close()
+    End Sub
+End Class
