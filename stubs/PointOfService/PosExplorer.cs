@@ -159,15 +159,22 @@ namespace Microsoft.PointOfService
             watcher.Change(1000, Timeout.Infinite);
         }
 
-        /// <summary>Runs a handler on the synchronizing object's thread, or here when there is none.</summary>
+        /// <summary>Queues a handler on the synchronizing object's thread, or runs it here when there is none.</summary>
         internal static void Raise(ISynchronizeInvoke synchronizer, Delegate handler, object sender, EventArgs e)
         {
             if (handler == null)
                 return;
-            if (synchronizer != null && synchronizer.InvokeRequired)
-                synchronizer.BeginInvoke(handler, new[] { sender, e });
-            else
+            if (synchronizer == null)
                 handler.DynamicInvoke(sender, e);
+            else
+                try
+                {
+                    synchronizer.BeginInvoke(handler, new[] { sender, e });
+                }
+                catch (InvalidOperationException)
+                {
+                    // The form that takes the events has no window (not yet, or no more): nothing runs them.
+                }
         }
     }
 }
