@@ -198,9 +198,10 @@ namespace AveryBerkel6710SO_CS
         public override void ZeroScale()
         {
             sPort.Write("Z" + '\r');
-            // The zero command reads no reply. The wait only gives the scale time to act before
-            // the port is used again.
+            // The scale answers the zero command. Its reply is read after the wait, so the next
+            // command does not take it for its own.
             System.Threading.Thread.Sleep(1000);
+            sPort.ReadTo(((char)(0x3)).ToString());
         }
 
         #endregion Public Properties
