@@ -147,7 +147,7 @@ namespace System.Management
             throw ReadOnly();
         }
 
-        private static Exception ReadOnly()
+        protected static Exception ReadOnly()
         {
             return new NotSupportedException("The WMI stand-in only reads the device configuration.");
         }
@@ -166,7 +166,7 @@ namespace System.Management
 
         public ManagementObject CreateInstance()
         {
-            throw new NotSupportedException("The WMI stand-in only reads the device configuration.");
+            throw ReadOnly();
         }
     }
 
