@@ -22,26 +22,25 @@ class Program
         int command;
         while ((command = input.ReadByte()) >= 0)
         {
+            if (command != 'W' && command != 'S' && command != 'Z')
+                continue;
             string load = File.ReadAllText(args[0]).Trim();
-            bool motion = load == "motion";
-            decimal gross = motion ? 0 : decimal.Parse(load, CultureInfo.InvariantCulture);
-            decimal net = gross - zero;
             string reply;
-            switch ((char)command)
+            if (load == "motion")
+                reply = "S10";
+            else
             {
-                case 'W':
-                    reply = motion ? "S10" : gross > Capacity ? "S11" : net.ToString("00.000", CultureInfo.InvariantCulture) + "LB";
-                    break;
-                case 'S':
-                    reply = motion ? "S10" : net == 0 ? "S20" : "S00";
-                    break;
-                case 'Z':
-                    if (!motion)
-                        zero = gross;
-                    reply = motion ? "S10" : "S20";
-                    break;
-                default:
-                    continue;
+                decimal gross = decimal.Parse(load, CultureInfo.InvariantCulture);
+                decimal net = gross - zero;
+                if (command == 'W')
+                    reply = gross > Capacity ? "S11" : net.ToString("00.000", CultureInfo.InvariantCulture) + "LB";
+                else if (command == 'S')
+                    reply = net == 0 ? "S20" : "S00";
+                else
+                {
+                    zero = gross;
+                    reply = "S20";
+                }
             }
             byte[] bytes = Encoding.ASCII.GetBytes("\x02" + reply + "\x03");
             output.Write(bytes, 0, bytes.Length);
