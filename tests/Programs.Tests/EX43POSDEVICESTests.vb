@@ -28,6 +28,15 @@ Public Class EX43POSDEVICESTests
     End Sub
 
     <Fact>
+    Public Sub CopyToWrapsOnlyTheCopiedSlots()
+        Configure(<Device ServiceObject="Avery Berkel 6710 Scale" Path="scale"/>)
+        Dim devices As Object() = {"kept", Nothing, "kept"}
+        EX43_POSDEVICES.ROOT.MICROSOFTPOINTOFSERVICE.POSDevice.GetInstances().CopyTo(devices, 1)
+        Assert.Equal("Scale", CType(devices(1), EX43_POSDEVICES.ROOT.MICROSOFTPOINTOFSERVICE.POSDevice).Type)
+        Assert.Equal({"kept", "kept"}, {devices(0), devices(2)})
+    End Sub
+
+    <Fact>
     Public Sub ClickingTwiceListsTheDevicesOnce()
         Configure(<Device ServiceObject="Avery Berkel 6710 Scale" Path="scale"/>)
         Using form As New EX43_POSDEVICES.Form1()

@@ -487,11 +487,9 @@ Namespace ROOT.MICROSOFTPOINTOFSERVICE
             Public Overridable Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
                 privColObj.CopyTo(array, index)
                 Dim nCtr As Integer
-                ' Every slot from 0 to the end of the array is converted, not only those from
-                ' index on. Each slot must therefore hold a ManagementObject, and the array's
-                ' element type must accept both ManagementObject and DeviceProperty, such as
-                ' Object().
-                For nCtr = 0 To array.Length - 1
+                ' Only the copied slots, from index on, are converted. The array's element type
+                ' must accept both ManagementObject and DeviceProperty, such as Object().
+                For nCtr = index To index + privColObj.Count - 1
                     array.SetValue(New DeviceProperty(CType(array.GetValue(nCtr), System.Management.ManagementObject)), nCtr)
                 Next
             End Sub

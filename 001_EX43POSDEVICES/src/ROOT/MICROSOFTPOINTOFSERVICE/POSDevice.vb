@@ -1012,7 +1012,7 @@ Namespace ROOT.MICROSOFTPOINTOFSERVICE
                 ' POSDevice wrappers, so its element type must accept both, such as Object.
                 privColObj.CopyTo(array, index)
                 Dim iter As Integer
-                For iter = 0 To array.Length - 1
+                For iter = index To index + privColObj.Count - 1
                     array.SetValue(New POSDevice(CType(array.GetValue(iter), System.Management.ManagementObject)), iter)
                 Next iter
             End Sub

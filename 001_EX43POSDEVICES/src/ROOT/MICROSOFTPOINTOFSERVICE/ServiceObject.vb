@@ -856,7 +856,7 @@ Namespace ROOT.MICROSOFTPOINTOFSERVICE
                 ' both, for example Object.
                 Me.privColObj.CopyTo(array, index)
                 Dim nCtr As Integer
-                For nCtr = 0 To (array.Length - 1)
+                For nCtr = index To (index + Me.privColObj.Count - 1)
                     array.SetValue(New ServiceObject(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
                 Next
             End Sub
