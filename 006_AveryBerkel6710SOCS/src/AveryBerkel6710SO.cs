@@ -121,6 +121,8 @@ namespace AveryBerkel6710SO_CS
             sPort.Write("W" + '\r');
             // Avery demo in C# say 1000ms to wake up the terminal :(
             System.Threading.Thread.Sleep(1000);
+            // After that wait, the reply must end within timeout milliseconds.
+            sPort.ReadTimeout = timeout;
             try
             {
                 // ReadTo returns everything up to the ETX character (0x03) and drops the ETX
@@ -130,9 +132,8 @@ namespace AveryBerkel6710SO_CS
             }
             catch (Exception e)
             {//timeout error
-                // Any read failure returns -1, the same value the status replies below return.
-                // Callers cannot tell a failed read from a status-only reply.
-                return -1;
+                // A failed read is passed on, so callers can tell it from a status-only reply (-1).
+                throw;
             }
             // Characters 1 to 3 hold a status code. "S10" and "S11" are replies that carry no
             // weight, so both return -1.
@@ -199,8 +200,9 @@ namespace AveryBerkel6710SO_CS
         {
             sPort.Write("Z" + '\r');
             // The scale answers the zero command. Its reply is read after the wait, so the next
-            // command does not take it for its own.
+            // command does not take it for its own; it must end within one more second.
             System.Threading.Thread.Sleep(1000);
+            sPort.ReadTimeout = 1000;
             sPort.ReadTo(((char)(0x3)).ToString());
         }
 
@@ -219,6 +221,7 @@ namespace AveryBerkel6710SO_CS
          
             sPort.Write("S" + '\r');
             System.Threading.Thread.Sleep(1000);
+            sPort.ReadTimeout = 1000;
             try
             {
                 buff = sPort.ReadTo(((char)(0x3)).ToString()).ToArray();
