@@ -41,9 +41,9 @@ Public Class Form1
             res = myScale.ReadWeight(1000)
 
         Catch ex As Exception
-            ' A failed or timed-out read sets "0.00", which becomes a Decimal zero, so it shows as
-            ' 0.00 lbs with status Ready.
-            res = "0.00"
+            ' A failed or timed-out read, or no scale, shows an error and keeps the last weight.
+            ttStatus.Text = "Scale Error"
+            Exit Sub
         End Try
 
         'Error Weight in negatives
@@ -71,14 +71,23 @@ Public Class Form1
     End Sub
 
     Private Sub btnZS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZS.Click
-        myScale.ZeroScale()
-        ttStatus.Text = "Zero Command called, check scale display"
+        Try
+            myScale.ZeroScale()
+            ttStatus.Text = "Zero Command called, check scale display"
+        Catch ex As Exception
+            ttStatus.Text = "Scale Error"
+        End Try
 
     End Sub
 
     Private Sub btnStatus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStatus.Click
         Dim errmsg As String
-        errmsg = myScale.CheckHealth(HealthCheckLevel.Internal)
+        Try
+            errmsg = myScale.CheckHealth(HealthCheckLevel.Internal)
+        Catch ex As Exception
+            ttStatus.Text = "Scale Error"
+            Exit Sub
+        End Try
         Select Case errmsg
             Case "11"
                 ttStatus.Text = "Scale Stable and not at Zero"
@@ -91,5 +100,14 @@ Public Class Form1
         End Select
 
 
+    End Sub
+
+    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Undoes the constructor's open, claim and enable, in reverse order.
+        If myScale IsNot Nothing Then
+            myScale.DeviceEnabled = False
+            myScale.Release()
+            myScale.Close()
+        End If
     End Sub
 End Class

@@ -44,6 +44,14 @@ Module Lines
         Return StartLine(Path.Combine(folder, linkName), "EXEC:""mono " & scale & " " & Path.Combine(folder, "load") & """")
     End Function
 
+    ''' <summary>A line at folder/linkName whose other end answers each command with reply (printf's
+    ''' escapes; "" answers nothing).</summary>
+    Public Function StartReplier(folder As String, linkName As String, reply As String) As Process
+        Dim script = Path.Combine(folder, "replier.sh")
+        File.WriteAllText(script, "while [ -n ""$(head -c 2)"" ]; do printf '" & reply & "'; done")
+        Return StartLine(Path.Combine(folder, linkName), "EXEC:""sh " & script & """")
+    End Function
+
     Public Sub SetLoad(folder As String, load As String)
         File.WriteAllText(Path.Combine(folder, "load"), load)
     End Sub

@@ -40,6 +40,22 @@ Public Class ScaleSOTestTests
     End Sub
 
     <Fact>
+    Public Sub ClosingTheFormFreesTheScale()
+        Assert.True(HoldsTheLine())
+        form.Close()
+        Assert.False(HoldsTheLine())
+    End Sub
+
+    ''' <summary>Whether this process has the scale's line open.</summary>
+    Private Function HoldsTheLine() As Boolean
+        Dim find = Process.Start(New ProcessStartInfo("find", "-L /proc/" & Process.GetCurrentProcess().Id & "/fd -samefile " & Path.Combine(folder, "scale")) With
+                                 {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Dim held As Boolean = find.StandardOutput.ReadToEnd() <> ""
+        find.WaitForExit()
+        Return held
+    End Function
+
+    <Fact>
     Public Sub StatusShowsEachStateOfTheScale()
         form.btnStatus.PerformClick()
         Assert.Equal("Scale Stable and not at Zero", form.ttStatus.Text)
@@ -71,6 +87,40 @@ Public Class ScaleSOTestNotFoundTests
         Try
             Using form As New ScaleSOTest.Form1()
                 Assert.Equal("Scale Not Found", form.ttStatus.Text)
+            End Using
+        Finally
+            StopLine(scale)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EachButtonWithoutAScaleShowsAnError()
+        Configure()
+        Using form As New ScaleSOTest.Form1()
+            form.Show()
+            For Each button In {form.btnGW, form.btnZS, form.btnStatus}
+                form.ttStatus.Text = ""
+                button.PerformClick()
+                Assert.Equal("Scale Error", form.ttStatus.Text)
+            Next
+            Assert.DoesNotContain("lbs", form.lblResult.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASilentScaleShowsAnErrorInsteadOfHanging()
+        Dim folder = Configure(<Device ServiceObject="Avery Berkel 6710 Scale" Path="scale"/>)
+        Dim scale = StartReplier(folder, "scale", "")
+        Try
+            Using form As New ScaleSOTest.Form1()
+                form.Show()
+                form.btnStatus.PerformClick()
+                Assert.Equal("Unkown Error", form.ttStatus.Text)
+                form.btnGW.PerformClick()
+                Assert.Equal("Scale Error", form.ttStatus.Text)
+                form.ttStatus.Text = ""
+                form.btnZS.PerformClick()
+                Assert.Equal("Scale Error", form.ttStatus.Text)
             End Using
         Finally
             StopLine(scale)
