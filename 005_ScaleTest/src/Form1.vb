@@ -4,9 +4,9 @@ Public Class Form1
 
     ''' <summary>
     ''' Settings must match the scale: 9600 baud, even parity, 7 data bits, one stop bit. Each click
-    ''' opens and closes the port.
+    ''' opens and closes the port. A read waits at most one second for the end marker.
     ''' </summary>
-    Dim sPort As New SerialPort("COM1", 9600, Parity.Even, 7, StopBits.One)
+    Dim sPort As New SerialPort("COM1", 9600, Parity.Even, 7, StopBits.One) With {.ReadTimeout = 1000}
 
     Private Sub btnGetWeight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetWeight.Click
 
@@ -19,20 +19,18 @@ Public Class Form1
         Try
             ' Reads up to the Chr(3) end marker, which ReadTo drops; character 0 is never used.
             ip = sPort.ReadTo(Chr(3)).ToCharArray
+            ' Characters 1 to 3 hold the status code; any other code is read as a weight,
+            ' characters 1 to 8. A failed read or a shorter reply shows the error and lists nothing.
+            If ip(1) & ip(2) & ip(3) = "S10" Then
+                ttStatus.Text = "Scale in motion"
+            ElseIf ip(1) & ip(2) & ip(3) = "S11" Then
+                ttStatus.Text = "Scale Over Capacity"
+            Else
+                lstitems.Items.Add(ip(1) & ip(2) & ip(3) & ip(4) & ip(5) & ip(6) & ip(7) & ip(8))
+            End If
         Catch ex As Exception
             ttStatus.Text = "Scale Error"
         End Try
-
-
-        ' Characters 1 to 3 hold the status code; any other code is read as a weight, characters 1
-        ' to 8.
-        If ip(1) & ip(2) & ip(3) = "S10" Then
-            ttStatus.Text = "Scale in motion"
-        ElseIf ip(1) & ip(2) & ip(3) = "S11" Then
-            ttStatus.Text = "Scale Over Capacity"
-        Else
-            lstitems.Items.Add(ip(1) & ip(2) & ip(3) & ip(4) & ip(5) & ip(6) & ip(7) & ip(8))
-        End If
         sPort.Close()
     End Sub
 
@@ -45,14 +43,14 @@ Public Class Form1
         Thread.Sleep(1000)
         Try
             p = sPort.ReadTo(Chr(3)).ToCharArray
+            If p(1) & p(2) & p(3) = "S10" Then
+                ttStatus.Text = "Scale in motion"
+            ElseIf p(1) & p(2) & p(3) = "S20" Then
+                ttStatus.Text = "Scale at Zero"
+            End If
         Catch ex As Exception
             ttStatus.Text = "Scale Error"
         End Try
-        If p(1) & p(2) & p(3) = "S10" Then
-            ttStatus.Text = "Scale in motion"
-        ElseIf p(1) & p(2) & p(3) = "S20" Then
-            ttStatus.Text = "Scale at Zero"
-        End If
         sPort.Close()
     End Sub
 
@@ -64,16 +62,16 @@ Public Class Form1
         Thread.Sleep(1000)
         Try
             p = sPort.ReadTo(Chr(3)).ToCharArray
+            If p(1) & p(2) & p(3) = "S10" Then
+                ttStatus.Text = "Scale in motion"
+            ElseIf p(1) & p(2) & p(3) = "S20" Then
+                ttStatus.Text = "Scale at Zero and Stable"
+            ElseIf p(1) & p(2) & p(3) = "S00" Then
+                ttStatus.Text = "Scale Not at Zero and Stable"
+            End If
         Catch ex As Exception
             ttStatus.Text = "Scale Error"
         End Try
-        If p(1) & p(2) & p(3) = "S10" Then
-            ttStatus.Text = "Scale in motion"
-        ElseIf p(1) & p(2) & p(3) = "S20" Then
-            ttStatus.Text = "Scale at Zero and Stable"
-        ElseIf p(1) & p(2) & p(3) = "S00" Then
-            ttStatus.Text = "Scale Not at Zero and Stable"
-        End If
         sPort.Close()
     End Sub
 End Class

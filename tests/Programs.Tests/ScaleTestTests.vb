@@ -58,3 +58,41 @@ Public Class ScaleTestTests
     End Sub
 
 End Class
+
+Public Class ScaleTestFaultyReplyTests
+
+    Private Sub UseLine(reply As String, use As Action(Of ScaleTest.Form1))
+        Dim folder = Configure()
+        Environment.CurrentDirectory = folder
+        Dim line = StartReplier(folder, "COM1", reply)
+        Try
+            Using form As New ScaleTest.Form1()
+                form.Show()
+                use(form)
+                Assert.Empty(form.lstitems.Items)
+            End Using
+        Finally
+            StopLine(line)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyReplyShowsAnErrorAndFreesThePort()
+        UseLine("\002\003", Sub(form)
+                                For Each button In {form.btnGetWeight, form.btnZero, form.btnStatus, form.btnGetWeight}
+                                    form.ttStatus.Text = ""
+                                    button.PerformClick()
+                                    Assert.Equal("Scale Error", form.ttStatus.Text)
+                                Next
+                            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ASilentScaleShowsAnErrorInsteadOfHanging()
+        UseLine("", Sub(form)
+                        form.btnGetWeight.PerformClick()
+                        Assert.Equal("Scale Error", form.ttStatus.Text)
+                    End Sub)
+    End Sub
+
+End Class
