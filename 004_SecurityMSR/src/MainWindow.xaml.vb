@@ -107,7 +107,9 @@ Class MainWindow
         'Read the rows and data
         While reader.Read()
             Dim EmployeeID As String = reader("EmployeeID")
-            Dim Name As String = reader("Name")
+            ' An empty Name reads as ""; a row without a BadgeNumber matches no card.
+            Dim Name As String = reader("Name").ToString()
+            If IsDBNull(reader("BadgeNumber")) Then Continue While
             Dim AccountCardNum As String = reader("BadgeNumber")
             Dim IsAllowed As Boolean = reader("Access")
             'Compare the card Number
