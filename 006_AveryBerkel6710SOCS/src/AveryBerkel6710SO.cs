@@ -148,9 +148,10 @@ namespace AveryBerkel6710SO_CS
             else
             {
                 // Six characters from index 1 are parsed as the weight, so a reply of "01.250"
-                // gives 1.250. The result is in the unit reported by WeightUnit. A reply that is
-                // not numeric makes decimal.Parse throw FormatException; it does not return -1.
-                wt = decimal.Parse(buff[1].ToString() + buff[2].ToString() + buff[3].ToString() + buff[4].ToString() + buff[5].ToString() + buff[6].ToString());
+                // gives 1.250 whatever the culture. The result is in the unit reported by WeightUnit.
+                // A reply that is not numeric makes decimal.Parse throw FormatException; it does not
+                // return -1.
+                wt = decimal.Parse(buff[1].ToString() + buff[2].ToString() + buff[3].ToString() + buff[4].ToString() + buff[5].ToString() + buff[6].ToString(), System.Globalization.CultureInfo.InvariantCulture);
                 return wt;
             }
         }

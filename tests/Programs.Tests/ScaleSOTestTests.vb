@@ -24,6 +24,18 @@ Public Class ScaleSOTestTests
     End Sub
 
     <Fact>
+    Public Sub GetWeightReadsTheScalesPointUnderACommaCulture()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            form.btnGW.PerformClick()
+            Assert.Equal("1,250 lbs", form.lblResult.Text)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub GetWeightInMotionAsksTheStatus()
         SetLoad(folder, "motion")
         form.btnGW.PerformClick()
