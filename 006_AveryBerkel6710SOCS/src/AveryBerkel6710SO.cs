@@ -123,26 +123,19 @@ namespace AveryBerkel6710SO_CS
             System.Threading.Thread.Sleep(1000);
             // After that wait, the reply must end within timeout milliseconds.
             sPort.ReadTimeout = timeout;
-            try
-            {
-                // ReadTo returns everything up to the ETX character (0x03) and drops the ETX
-                // itself. Element 0 of the reply is never inspected; the status and weight fields
-                // start at index 1.
-                buff = sPort.ReadTo(((char)(0x3)).ToString()).ToArray();
-            }
-            catch (Exception e)
-            {//timeout error
-                // A failed read is passed on, so callers can tell it from a status-only reply (-1).
-                throw;
-            }
+            // ReadTo returns everything up to the ETX character (0x03) and drops the ETX
+            // itself. Element 0 of the reply is never inspected; the status and weight fields
+            // start at index 1. A failed read is passed on, so callers can tell it from a
+            // status-only reply (-1).
+            buff = sPort.ReadTo(((char)(0x3)).ToString()).ToArray();
             // Characters 1 to 3 hold a status code. "S10" and "S11" are replies that carry no
             // weight, so both return -1.
             if ((buff[1].ToString() + buff[2].ToString() + buff[3].ToString()) == "S10")
-            {//Stable Under Load
+            {//In Motion
                 return -1;
             }
             else if ((buff[1].ToString() + buff[2].ToString() + buff[3].ToString()) == "S11")
-            {//Stable At Zero
+            {//Over Capacity
                 return -1;
             }
             else
@@ -227,27 +220,27 @@ namespace AveryBerkel6710SO_CS
             {
                 buff = sPort.ReadTo(((char)(0x3)).ToString()).ToArray();
             }
-            catch (Exception e)
+            catch (Exception)
             {//timeout error
                 // When the read fails, buff is still the new 7-element array of '\0' characters.
                 // None of the later comparisons match it, so "15" is what gets returned.
-                health = 15.ToString();
+                health = "15";
             }
             if ((buff[1].ToString() + buff[2].ToString() + buff[3].ToString()) == "S10")
-            {//Stable Under Load
-                health = 12.ToString();
+            {//In Motion
+                health = "12";
             }
             else if ((buff[1].ToString() + buff[2].ToString() + buff[3].ToString()) == "S20")
-            {//Stable Over Load
-                health = 13.ToString();
+            {//Stable At Zero
+                health = "13";
             }
             else if ((buff[1].ToString() + buff[2].ToString() + buff[3].ToString()) == "S00")
-            {//Not Stable
-                health = 11.ToString();
+            {//Stable Not At Zero
+                health = "11";
             }
             else if ((buff[1].ToString() + buff[2].ToString() + buff[3].ToString()) == "S00")
             {//Communications OK
-                health = 201.ToString();
+                health = "201";
             }
             return health;
         }
@@ -330,8 +323,6 @@ namespace AveryBerkel6710SO_CS
 
         public override void Claim(int timeout)
         {
-            int n = 0;
-            timeout = n + 100;
         }
 
         public override bool Claimed
@@ -363,7 +354,6 @@ namespace AveryBerkel6710SO_CS
             }
             set
             {
-                bool enabled = DeviceEnabled;
             }
         }
 
@@ -416,8 +406,6 @@ namespace AveryBerkel6710SO_CS
 
         public override void Release()
         {
-            int n = 0;
-            n = n + 1;
         }
 
         public override void ResetStatistic(string statistic)
