@@ -90,10 +90,10 @@ Class MainWindow
         Dim encode As New ASCIIEncoding
         ' Stays True while no row has matched; any match clears it, so only unknown cards reach
         ' InvalidCard.
-        Dim BadgeNumber = True
+        Dim CardNotFound = True
         ' Track 2 bytes become ASCII text, so a stored BadgeNumber must hold exactly the same
         ' characters, with no trimming or case folding.
-        Dim HexEncodedData As String = encode.GetString(myMSR.Track2Data)
+        Dim SwipedCardNum As String = encode.GetString(myMSR.Track2Data)
         Dim conn As New OleDbConnection
         Dim cmd As New OleDbCommand
         'Connect to database
@@ -113,16 +113,16 @@ Class MainWindow
             Dim AccountCardNum As String = reader("BadgeNumber")
             Dim IsAllowed As Boolean = reader("Access")
             'Compare the card Number
-            If AccountCardNum = HexEncodedData Then
+            If AccountCardNum = SwipedCardNum Then
                 'When card matched
-                If IsAllowed.Equals(True) Then
+                If IsAllowed Then
                     'Show access Granted/Name
                     Dispatcher.BeginInvoke(Windows.Threading.DispatcherPriority.Normal, New AccessGrantedDelegate(AddressOf AccessGranted), Name)
-                    BadgeNumber = False
+                    CardNotFound = False
                 Else
                     'Show Access denied/Name
-                    Dispatcher.BeginInvoke(Windows.Threading.DispatcherPriority.Normal, New AccessGrantedDelegate(AddressOf AccessDenied), Name)
-                    BadgeNumber = False
+                    Dispatcher.BeginInvoke(Windows.Threading.DispatcherPriority.Normal, New AccessDeniedDelegate(AddressOf AccessDenied), Name)
+                    CardNotFound = False
                 End If
 
                 ' The first matching row decides; later rows with the same BadgeNumber are never
@@ -130,7 +130,7 @@ Class MainWindow
                 Exit While
             End If
         End While
-        If BadgeNumber.Equals(True) Then
+        If CardNotFound Then
             Dispatcher.BeginInvoke(Windows.Threading.DispatcherPriority.Normal, New Action(AddressOf InvalidCard))
         End If
         'Close all database connections and empty variables
