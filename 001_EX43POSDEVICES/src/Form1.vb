@@ -12,7 +12,7 @@ Public Class Form1
 
         Dim avail As String = "N"
         Dim type As String
-        Dim iname As String
+        Dim soName As String
         Dim line As String
         lstPOSDevices.Items.Clear()
         If posDevices.Count > 0 Then
@@ -20,10 +20,10 @@ Public Class Form1
                 ' Reset per device, or a disabled device listed after an enabled one shows Y.
                 avail = "N"
                 If dev.Enabled = True Then avail = "Y"
-                type = dev.Type.ToString
-                iname = dev.SoName.ToString
+                type = dev.Type
+                soName = dev.SoName
                 ' PadRight never truncates, so longer values shift the later columns.
-                line = type.PadRight(15) & vbTab & iname.PadRight(40) & vbTab & avail.ToString & vbTab & dev.Path.ToString
+                line = type.PadRight(15) & vbTab & soName.PadRight(40) & vbTab & avail & vbTab & dev.Path.ToString
                 lstPOSDevices.Items.Add(line)
             Next
         End If
