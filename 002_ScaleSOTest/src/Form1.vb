@@ -47,7 +47,7 @@ Public Class Form1
         End Try
 
         'Error Weight in negatives
-        If res = "-1" Then
+        If res = -1 Then
             ' Only the replies 11, 12 and 13 are mapped. Any other reply shows as an unknown
             ' error.
             errmsg = myScale.CheckHealth(HealthCheckLevel.Internal)

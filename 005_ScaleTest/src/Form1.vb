@@ -10,7 +10,7 @@ Public Class Form1
 
     Private Sub btnGetWeight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetWeight.Click
 
-        Dim ip(15) As Char
+        Dim reply(15) As Char
 
         sPort.Open()
         sPort.Write("W" & Chr(13))
@@ -18,15 +18,15 @@ Public Class Form1
         Thread.Sleep(1000)
         Try
             ' Reads up to the Chr(3) end marker, which ReadTo drops; character 0 is never used.
-            ip = sPort.ReadTo(Chr(3)).ToCharArray
+            reply = sPort.ReadTo(Chr(3)).ToCharArray
             ' Characters 1 to 3 hold the status code; any other code is read as a weight,
             ' characters 1 to 8. A failed read or a shorter reply shows the error and lists nothing.
-            If ip(1) & ip(2) & ip(3) = "S10" Then
+            If reply(1) & reply(2) & reply(3) = "S10" Then
                 ttStatus.Text = "Scale in motion"
-            ElseIf ip(1) & ip(2) & ip(3) = "S11" Then
+            ElseIf reply(1) & reply(2) & reply(3) = "S11" Then
                 ttStatus.Text = "Scale Over Capacity"
             Else
-                lstitems.Items.Add(ip(1) & ip(2) & ip(3) & ip(4) & ip(5) & ip(6) & ip(7) & ip(8))
+                lstitems.Items.Add(reply(1) & reply(2) & reply(3) & reply(4) & reply(5) & reply(6) & reply(7) & reply(8))
             End If
         Catch ex As Exception
             ttStatus.Text = "Scale Error"
@@ -36,16 +36,16 @@ Public Class Form1
 
     Private Sub btnZero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZero.Click
 
-        Dim p(6) As Char
+        Dim reply(6) As Char
 
         sPort.Open()
         sPort.Write("Z" & Chr(13))
         Thread.Sleep(1000)
         Try
-            p = sPort.ReadTo(Chr(3)).ToCharArray
-            If p(1) & p(2) & p(3) = "S10" Then
+            reply = sPort.ReadTo(Chr(3)).ToCharArray
+            If reply(1) & reply(2) & reply(3) = "S10" Then
                 ttStatus.Text = "Scale in motion"
-            ElseIf p(1) & p(2) & p(3) = "S20" Then
+            ElseIf reply(1) & reply(2) & reply(3) = "S20" Then
                 ttStatus.Text = "Scale at Zero"
             End If
         Catch ex As Exception
@@ -55,18 +55,18 @@ Public Class Form1
     End Sub
 
     Private Sub btnStatus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStatus.Click
-        Dim p(6) As Char
+        Dim reply(6) As Char
 
         sPort.Open()
         sPort.Write("S" & Chr(13))
         Thread.Sleep(1000)
         Try
-            p = sPort.ReadTo(Chr(3)).ToCharArray
-            If p(1) & p(2) & p(3) = "S10" Then
+            reply = sPort.ReadTo(Chr(3)).ToCharArray
+            If reply(1) & reply(2) & reply(3) = "S10" Then
                 ttStatus.Text = "Scale in motion"
-            ElseIf p(1) & p(2) & p(3) = "S20" Then
+            ElseIf reply(1) & reply(2) & reply(3) = "S20" Then
                 ttStatus.Text = "Scale at Zero and Stable"
-            ElseIf p(1) & p(2) & p(3) = "S00" Then
+            ElseIf reply(1) & reply(2) & reply(3) = "S00" Then
                 ttStatus.Text = "Scale Not at Zero and Stable"
             End If
         Catch ex As Exception
