@@ -21,7 +21,7 @@ namespace WASPCashDrawerSO_CS
             // Send the drawer-kick command to open the drawer
             sPort.Open();
             // ESC p sequence: the three bytes after 'p' are sent unchanged as the kick parameters.
-            sPort.Write(string.Concat(new object[] { '\x1B', 'p', '\x0000', '\x19', '\x1E' }));
+            sPort.Write("\u001Bp\0\u0019\u001E");
             // Closing after each kick leaves the port free between openings.
             sPort.Close();
         }
