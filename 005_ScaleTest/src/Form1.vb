@@ -10,7 +10,7 @@ Public Class Form1
 
     Private Sub btnGetWeight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetWeight.Click
 
-        Dim reply(15) As Char
+        Dim reply() As Char
 
         sPort.Open()
         sPort.Write("W" & Chr(13))
@@ -36,7 +36,7 @@ Public Class Form1
 
     Private Sub btnZero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZero.Click
 
-        Dim reply(6) As Char
+        Dim reply() As Char
 
         sPort.Open()
         sPort.Write("Z" & Chr(13))
@@ -55,7 +55,7 @@ Public Class Form1
     End Sub
 
     Private Sub btnStatus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStatus.Click
-        Dim reply(6) As Char
+        Dim reply() As Char
 
         sPort.Open()
         sPort.Write("S" & Chr(13))
